@@ -66,6 +66,7 @@ Module KeyMan
                 End If
             Next
         Catch e As ManagementException
+        Catch e As NotImplementedException
         End Try
         Return tmp
     End Function
