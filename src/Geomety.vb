@@ -9,7 +9,7 @@ Public Class _vertex
 
     Function asString() As String
         Dim result As String
-        result = ("v " + x.ToString("N6") + " " + y.ToString("N6") + " " + z.ToString("N6")).Replace(",", ".")
+        result = ("v " + x.ToString("F6") + " " + y.ToString("F6") + " " + z.ToString("F6")).Replace(",", ".")
         Return result
     End Function
 End Class

@@ -20,14 +20,14 @@ Public Class fmMain
     ''' <summary>
     ''' Applies the unlicensed limit across all schematics in one export, because objectsExported is
     ''' reset only when Start is clicked. Objects are checked before the counter increments, so
-    ''' counts 0 to 50 are exported (51 objects) and the rest are skipped.
+    ''' counts 0 to 49 are exported (50 objects) and the rest are skipped.
     ''' </summary>
     Private Sub processSchematic(ByRef schm As MWOffice.Schematic)
         Dim num As Integer = schm.Layout.DrawingObjects.Count
         For i = 1 To num
-            If ((objectsExported > 50) And Not licenseOK) Then
+            If ((objectsExported >= 50) And Not licenseOK) Then
                 ' show ony once
-                If (objectsExported = 51) Then
+                If (objectsExported = 50) Then
                     Dim f As New fmResticted
                     f.ShowDialog()
                 End If
@@ -95,6 +95,10 @@ Public Class fmMain
         Dim blend = shape.DrawingLayer.Blend
         Dim color = shape.DrawingLayer.FillColor
         Dim surfaceMat = obj.materials.byValues(color, blend)
+        If surfaceMat < 0 Then
+            surfaceMat = obj.materials.Add(color, blend)
+        End If
+        z1 = z1 * scale
 
         ' p2 and p4 now hold the centre, not the max corner. For example, x from 1 to 3 gives a =
         ' 1 and centre 2.
@@ -127,6 +131,12 @@ Public Class fmMain
 
             t = t + 0.15
         End While
+
+        ' close the side wall
+        Dim sc As New _surface
+        sc.item.Add(tmp - 1) : sc.item.Add(tmp) : sc.item.Add(numV0 + 2) : sc.item.Add(numV0 + 1)
+        sc.colorIndex = surfaceMat
+        obj.surfaces.Add(sc)
 
         surfTop.colorIndex = surfaceMat
         obj.surfaces.Add(surfTop)
@@ -372,7 +382,7 @@ Public Class fmMain
         End If
     End Sub
 
-    Private Sub cbSeparateFiles_CheckStateChanged(sender As Object, e As EventArgs)
+    Private Sub cbSeparateFiles_CheckStateChanged(sender As Object, e As EventArgs) Handles cbSeparateFiles.CheckStateChanged
         If cbSeparateFiles.Checked And (Path.GetFileName(tbFileName.Text) <> "") Then
             ' got file name not folder
             tbFileName.Text = Path.GetDirectoryName(tbFileName.Text) & Path.DirectorySeparatorChar

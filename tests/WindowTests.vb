@@ -70,7 +70,7 @@ Public Class WindowTests
         Dim box As TextBox = find(f, "tbFileName")
         box.Text = Path.Combine(folder, "scene.obj")
 
-        CType(find(f, "cbSeparateFiles"), CheckBox).Checked = True
+        CType(find(f, "cbSeparateFiles"), CheckBox).CheckState = CheckState.Checked
 
         Assert.Equal(folder & Path.DirectorySeparatorChar, box.Text)
     End Sub
