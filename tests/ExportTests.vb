@@ -51,10 +51,10 @@ Public Class ExportTests
         ' A triangle and a 42-point ellipse, each with a bottom and a top vertex a point.
         Assert.Equal(2 * 3 + 2 * 42, obj.vertices.Count)
         Assert.Equal({1000.0, 0, 500}, obj.vertices(2))
-        ' Sides, top and bottom: each vertex of a closed prism stands in two sides and one cap.
         Assert.Equal({"mtl_0", "mtl_1"}, obj.faces.Select(Function(s) s.material).Distinct())
         Assert.Equal(3 + 2, obj.faces.Where(Function(s) s.material = "mtl_0").Count)
         Assert.Equal(42 + 2, obj.faces.Where(Function(s) s.material = "mtl_1").Count)
+        ' Sides, top and bottom: each vertex of a closed prism stands in two sides and one cap.
         Assert.All(Enumerable.Range(1, obj.vertices.Count), Sub(v) Assert.Equal(3, obj.faces.Where(Function(s) s.items.Contains(v)).Count))
         Assert.Equal({500.0, 502}, obj.zOf("mtl_0"))
         Assert.Equal({250.0, 260}, obj.zOf("mtl_1"))
