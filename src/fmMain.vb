@@ -63,7 +63,7 @@ Public Class fmMain
 
     ''' <summary>
     ''' Builds a prism from the ellipse's bounding box. The shape is skipped unless it has exactly 4
-    ''' vertices.
+    ''' vertices, and, as in exportPolygon, when its layer is hidden.
     ''' </summary>
     Private Sub exportEllipse(ByRef shape As MWOffice.Shape)
         If shape.Vertices.Count <> 4 Then
@@ -86,6 +86,9 @@ Public Class fmMain
         Dim t1 As Double = shape.DrawingLayer.Thickness
         Dim z1 As Double = shape.DrawingLayer.ZPosition
         Dim visible As Boolean = shape.DrawingLayer.Visible
+        If Not visible Then
+            Exit Sub
+        End If
 
         Dim surfTop = New _surface
         Dim surfBtmIdx = 0
@@ -275,7 +278,7 @@ Public Class fmMain
                 End If
             Next
             If Not cbSeparateFiles.Checked Then
-                obj.save(tbFileName.Text)
+                obj.save(getSaveFile())
             End If
             pbStatus.Value = 0 : pbShapes.Value = 0
 
@@ -356,7 +359,7 @@ Public Class fmMain
                 App = New MWOffice.Application
                 Project = App.Project
             Catch ex As Exception
-
+                MsgBox(ex.Message)
             End Try
         End If
         If (isAWRAvailable) Then

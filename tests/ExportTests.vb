@@ -65,6 +65,18 @@ Public Class ExportTests
     End Sub
 
     <Fact>
+    Sub OneFileToAFolderIsNamedAfterTheProjectFile()
+        writeProject("project Lab", "schematic A", "layer 0.002 0 1 0.5 255", "object", "polygon 0 0 1 0 1 1")
+        Dim f = startAWR()
+        CType(find(f, "tbFileName"), TextBox).Text = folder & Path.DirectorySeparatorChar
+        CType(find(f, "clbSchematics"), CheckedListBox).SetItemChecked(0, True)
+
+        Assert.Equal({"MessageBoxForm"}, export(f).shown)
+
+        Assert.Equal(6, New ObjFile(Path.Combine(folder, "test.project.obj")).vertices.Count)
+    End Sub
+
+    <Fact>
     Sub SeparateFilesWriteAnObjAndMtlPerSchematic()
         writeProject("project Lab", "layer 0.002 0 1 0.5 255",
                      "schematic A", "object", "polygon 0 0 1 0 1 1",
