@@ -245,7 +245,7 @@ Public Class fmMain
         Return saveFile
     End Function
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles bCreate.Click
+    Private Sub bCreate_Click(sender As Object, e As EventArgs) Handles bCreate.Click
         licenseOK = checkLicense()
         If isAWRAvailable() Then
             objectsExported = 0
