@@ -94,7 +94,7 @@ Public Class fmMain
         Dim surfBtmIdx = 0
         Dim surfBtm = New _surface
 
-        Dim numV0 = obj.vertices.Count : Dim tmp As Integer
+        Dim numV0 = obj.vertices.Count : Dim surfTopIdx As Integer
         Dim blend = shape.DrawingLayer.Blend
         Dim color = shape.DrawingLayer.FillColor
         Dim surfaceMat = obj.materials.byValues(color, blend)
@@ -110,23 +110,24 @@ Public Class fmMain
         ' A step of 0.15 rad gives 42 points, t = 0 to 6.15.
         While (t <= 2 * Math.PI)
             x = a * Math.Cos(t) + p2 : y = b * Math.Sin(t) + p4
-            ' Each point adds two vertices, bottom then top. tmp is the top index and tmp - 1 is
-            ' the bottom index, which all the face indices below rely on.
+            ' Each point adds two vertices, bottom then top. surfTopIdx is the top index and
+            ' surfTopIdx - 1 is the bottom index, which all the face indices below rely on.
             obj.addVertex(x * scale, y * scale, 0 + z1)
-            tmp = obj.addVertex(x * scale, y * Scale, t1 * Scale + z1)
+            surfTopIdx = obj.addVertex(x * scale, y * Scale, t1 * Scale + z1)
 
-            surfBtmIdx = tmp - 1
+            surfBtmIdx = surfTopIdx - 1
             surfBtm.item.Add(surfBtmIdx)
-            surfTop.item.Add(tmp)
+            surfTop.item.Add(surfTopIdx)
 
-            Dim i = tmp - numV0
+            Dim i = surfTopIdx - numV0
             ' i is 2 after the first point and 4 after the second, so side faces start at the
             ' second point.
             If (i > 2) Then
                 ' add side suraces
                 Dim sn As New _surface
-                ' Joins the previous pair (tmp-3, tmp-2) to the current pair (tmp-1, tmp).
-                sn.item.Add(tmp - 3) : sn.item.Add(tmp - 2) : sn.item.Add(tmp) : sn.item.Add(tmp - 1)
+                ' Joins the previous pair (surfTopIdx-3, surfTopIdx-2) to the current pair
+                ' (surfTopIdx-1, surfTopIdx).
+                sn.item.Add(surfTopIdx - 3) : sn.item.Add(surfTopIdx - 2) : sn.item.Add(surfTopIdx) : sn.item.Add(surfTopIdx - 1)
                 sn.colorIndex = surfaceMat
                 obj.surfaces.Add(sn)
 
@@ -137,7 +138,7 @@ Public Class fmMain
 
         ' close the side wall
         Dim sc As New _surface
-        sc.item.Add(tmp - 1) : sc.item.Add(tmp) : sc.item.Add(numV0 + 2) : sc.item.Add(numV0 + 1)
+        sc.item.Add(surfTopIdx - 1) : sc.item.Add(surfTopIdx) : sc.item.Add(numV0 + 2) : sc.item.Add(numV0 + 1)
         sc.colorIndex = surfaceMat
         obj.surfaces.Add(sc)
 
@@ -159,7 +160,7 @@ Public Class fmMain
         Dim srfc As _surface
         Dim scale As Integer = 1000
 
-        Dim tmp As Integer
+        Dim surfTopIdx As Integer
 
         Dim numV0 = obj.vertices.Count
         Dim t1 As Double = shape.DrawingLayer.Thickness
@@ -185,16 +186,16 @@ Public Class fmMain
                 Dim y = shape.Vertices.Item(i).y
                 obj.addVertex(x * scale, y * scale, 0 + z1)
 
-                tmp = obj.addVertex(x * scale, y * Scale, t1 * Scale + z1)
+                surfTopIdx = obj.addVertex(x * scale, y * Scale, t1 * Scale + z1)
 
-                surfBtmIdx = tmp - 1
+                surfBtmIdx = surfTopIdx - 1
                 surfBtm.item.Add(surfBtmIdx)
-                surfTop.item.Add(tmp)
+                surfTop.item.Add(surfTopIdx)
 
                 If i > 1 Then
                     ' add side suraces
                     srfc = New _surface
-                    srfc.item.Add(tmp - 3) : srfc.item.Add(tmp - 2) : srfc.item.Add(tmp) : srfc.item.Add(tmp - 1)
+                    srfc.item.Add(surfTopIdx - 3) : srfc.item.Add(surfTopIdx - 2) : srfc.item.Add(surfTopIdx) : srfc.item.Add(surfTopIdx - 1)
                     srfc.colorIndex = surfaceMat
                     obj.surfaces.Add(srfc)
 
@@ -205,7 +206,7 @@ Public Class fmMain
             srfc = New _surface
             ' Joins the last pair back to the first pair, which sits at numV0+1 (bottom) and
             ' numV0+2 (top).
-            srfc.item.Add(tmp - 1) : srfc.item.Add(tmp) : srfc.item.Add(numV0 + 2) : srfc.item.Add(numV0 + 1)
+            srfc.item.Add(surfTopIdx - 1) : srfc.item.Add(surfTopIdx) : srfc.item.Add(numV0 + 2) : srfc.item.Add(numV0 + 1)
             srfc.colorIndex = surfaceMat
             obj.surfaces.Add(srfc)
 
