@@ -113,7 +113,7 @@ Public Class fmMain
             ' Each point adds two vertices, bottom then top. surfTopIdx is the top index and
             ' surfTopIdx - 1 is the bottom index, which all the face indices below rely on.
             obj.addVertex(x * scale, y * scale, 0 + z1)
-            surfTopIdx = obj.addVertex(x * scale, y * Scale, t1 * Scale + z1)
+            surfTopIdx = obj.addVertex(x * scale, y * scale, t1 * scale + z1)
 
             surfBtmIdx = surfTopIdx - 1
             surfBtm.item.Add(surfBtmIdx)
@@ -186,7 +186,7 @@ Public Class fmMain
                 Dim y = shape.Vertices.Item(i).y
                 obj.addVertex(x * scale, y * scale, 0 + z1)
 
-                surfTopIdx = obj.addVertex(x * scale, y * Scale, t1 * Scale + z1)
+                surfTopIdx = obj.addVertex(x * scale, y * scale, t1 * scale + z1)
 
                 surfBtmIdx = surfTopIdx - 1
                 surfBtm.item.Add(surfBtmIdx)
