@@ -69,19 +69,19 @@ Public Class fmMain
         If shape.Vertices.Count <> 4 Then
             Exit Sub
         End If
-        Dim p1 As Double = shape.Vertices.Item(1).x
-        Dim p2 As Double = shape.Vertices.Item(1).x
-        Dim p3 As Double = shape.Vertices.Item(1).y
-        Dim p4 As Double = shape.Vertices.Item(1).y
+        Dim x1 As Double = shape.Vertices.Item(1).x
+        Dim x2 As Double = shape.Vertices.Item(1).x
+        Dim y1 As Double = shape.Vertices.Item(1).y
+        Dim y2 As Double = shape.Vertices.Item(1).y
         For iVert = 2 To shape.Vertices.Count
-            p1 = Math.Min(p1, shape.Vertices.Item(iVert).x)
-            p2 = Math.Max(p2, shape.Vertices.Item(iVert).x)
-            p3 = Math.Min(p3, shape.Vertices.Item(iVert).y)
-            p4 = Math.Max(p4, shape.Vertices.Item(iVert).y)
+            x1 = Math.Min(x1, shape.Vertices.Item(iVert).x)
+            x2 = Math.Max(x2, shape.Vertices.Item(iVert).x)
+            y1 = Math.Min(y1, shape.Vertices.Item(iVert).y)
+            y2 = Math.Max(y2, shape.Vertices.Item(iVert).y)
         Next
 
-        Dim a As Double = (p2 - p1) / 2
-        Dim b As Double = (p4 - p3) / 2
+        Dim a As Double = (x2 - x1) / 2
+        Dim b As Double = (y2 - y1) / 2
         Dim scale As Integer = 1000
         Dim t1 As Double = shape.DrawingLayer.Thickness
         Dim z1 As Double = shape.DrawingLayer.ZPosition
@@ -103,13 +103,13 @@ Public Class fmMain
         End If
         z1 = z1 * scale
 
-        ' p2 and p4 now hold the centre, not the max corner. For example, x from 1 to 3 gives a =
+        ' x2 and y2 now hold the centre, not the max corner. For example, x from 1 to 3 gives a =
         ' 1 and centre 2.
-        p2 = p1 + a : p4 = p3 + b
+        x2 = x1 + a : y2 = y1 + b
         Dim t As Double = 0 : Dim x, y As Double
         ' A step of 0.15 rad gives 42 points, t = 0 to 6.15.
         While (t <= 2 * Math.PI)
-            x = a * Math.Cos(t) + p2 : y = b * Math.Sin(t) + p4
+            x = a * Math.Cos(t) + x2 : y = b * Math.Sin(t) + y2
             ' Each point adds two vertices, bottom then top. surfTopIdx is the top index and
             ' surfTopIdx - 1 is the bottom index, which all the face indices below rely on.
             obj.addVertex(x * scale, y * scale, 0 + z1)
