@@ -83,7 +83,7 @@ Public Class fmMain
         Dim a As Double = (x2 - x1) / 2
         Dim b As Double = (y2 - y1) / 2
         Dim scale As Integer = 1000
-        Dim t1 As Double = shape.DrawingLayer.Thickness
+        Dim thickness As Double = shape.DrawingLayer.Thickness
         Dim z1 As Double = shape.DrawingLayer.ZPosition
         Dim visible As Boolean = shape.DrawingLayer.Visible
         If Not visible Then
@@ -113,7 +113,7 @@ Public Class fmMain
             ' Each point adds two vertices, bottom then top. surfTopIdx is the top index and
             ' surfTopIdx - 1 is the bottom index, which all the face indices below rely on.
             obj.addVertex(x * scale, y * scale, 0 + z1)
-            surfTopIdx = obj.addVertex(x * scale, y * scale, t1 * scale + z1)
+            surfTopIdx = obj.addVertex(x * scale, y * scale, thickness * scale + z1)
 
             surfBtmIdx = surfTopIdx - 1
             surfBtm.item.Add(surfBtmIdx)
@@ -163,7 +163,7 @@ Public Class fmMain
         Dim surfTopIdx As Integer
 
         Dim numV0 = obj.vertices.Count
-        Dim t1 As Double = shape.DrawingLayer.Thickness
+        Dim thickness As Double = shape.DrawingLayer.Thickness
         Dim z1 As Double = shape.DrawingLayer.ZPosition
         Dim visible As Boolean = shape.DrawingLayer.Visible
         If visible Then
@@ -186,7 +186,7 @@ Public Class fmMain
                 Dim y = shape.Vertices.Item(i).y
                 obj.addVertex(x * scale, y * scale, 0 + z1)
 
-                surfTopIdx = obj.addVertex(x * scale, y * scale, t1 * scale + z1)
+                surfTopIdx = obj.addVertex(x * scale, y * scale, thickness * scale + z1)
 
                 surfBtmIdx = surfTopIdx - 1
                 surfBtm.item.Add(surfBtmIdx)
