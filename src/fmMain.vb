@@ -312,11 +312,11 @@ Public Class fmMain
             ' if no project was loaded
             Return False
         End Try
-        Dim ret1 As Boolean = False
+        Dim changed As Boolean = False
         For i = 1 To Project.Schematics.Count
-            ret1 = ret1 Or (Project.Schematics.Item(i).Name <> clbSchematics.Items.Item(i - 1))
+            changed = changed Or (Project.Schematics.Item(i).Name <> clbSchematics.Items.Item(i - 1))
         Next
-        Return ret1
+        Return changed
     End Function
     Private Sub tReadSchematics_Tick(sender As Object, e As EventArgs) Handles tReadSchematics.Tick
         ' Stopped for the duration of the tick and restarted at the end, so ticks never overlap.
