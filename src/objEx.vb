@@ -28,7 +28,7 @@ Public Class objEx
     End Sub
 
 
-    Public Function addVertex(x As Double, y As Double, z As Double)
+    Public Function addVertex(x As Double, y As Double, z As Double) As Integer
 
         Dim V As New _vertex
         V.x = x
