@@ -26,7 +26,7 @@ Public Class fmMain
         Dim num As Integer = schm.Layout.DrawingObjects.Count
         For i = 1 To num
             If ((objectsExported >= 50) And Not licenseOK) Then
-                ' show ony once
+                ' show only once
                 If (objectsExported = 50) Then
                     Dim f As New fmResticted
                     f.ShowDialog()
@@ -123,7 +123,7 @@ Public Class fmMain
             ' i is 2 after the first point and 4 after the second, so side faces start at the
             ' second point.
             If (i > 2) Then
-                ' add side suraces
+                ' add side surfaces
                 Dim sn As New _surface
                 ' Joins the previous pair (surfTopIdx-3, surfTopIdx-2) to the current pair
                 ' (surfTopIdx-1, surfTopIdx).
@@ -193,7 +193,7 @@ Public Class fmMain
                 surfTop.item.Add(surfTopIdx)
 
                 If i > 1 Then
-                    ' add side suraces
+                    ' add side surfaces
                     srfc = New _surface
                     srfc.item.Add(surfTopIdx - 3) : srfc.item.Add(surfTopIdx - 2) : srfc.item.Add(surfTopIdx) : srfc.item.Add(surfTopIdx - 1)
                     srfc.colorIndex = surfaceMat

@@ -1,5 +1,5 @@
 ''' <summary>
-''' This class is used as modal info for resticted free version
+''' This class is used as modal info for restricted free version
 ''' </summary>
 ''' <remarks></remarks>
 Public Class fmResticted
